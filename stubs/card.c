@@ -1,7 +1,8 @@
 /* Stand-in for a card's driver library (USB2833, PCI8606): no card is driven here.
    Built once per card by the Makefile: CARD gives the card's prefix, HANDLE the handle type
-   that its declarations take, WITH_DO adds SetDeviceDO for the USB2833 program. The card counts as attached when the environment holds
-   <CARD>_DI; its characters give the 8 input lines, DI0 first ('1' On, any other Off). */
+   that its declarations take, WITH_DO adds SetDeviceDO for the USB2833 program. The card
+   counts as attached when the environment holds <CARD>_DI; its characters give the 8 input
+   lines, DI0 first ('1' On, any other Off). */
 #include <stdint.h>
 #include <stdlib.h>
 #include <string.h>
