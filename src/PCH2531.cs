@@ -74,10 +74,10 @@ namespace Sys
 		[DllImport("PCH2531.DLL", EntryPoint = "PCH2531_WritePortByte")]
 		public static extern int PCH2531_WritePortByte(IntPtr hDevice, uint nPort, byte Value);
 
-		[DllImport("PCH2531.DLL", EntryPoint = "PCH2531_WritePortByte")]
+		[DllImport("PCH2531.DLL", EntryPoint = "PCH2531_WritePortWord")]
 		public static extern int PCH2531_WritePortByte(IntPtr hDevice, uint nPort, short Value);
 
-		[DllImport("PCH2531.DLL", EntryPoint = "PCH2531_WritePortByte")]
+		[DllImport("PCH2531.DLL", EntryPoint = "PCH2531_WritePortUInt32Ex")]
 		public static extern int PCH2531_WritePortByte(IntPtr hDevice, uint nPort, uint Value);
 
 		[DllImport("PCH2531.DLL", EntryPoint = "PCH2531_ReadPortByte")]
