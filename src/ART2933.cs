@@ -75,7 +75,7 @@ namespace Sys
         [DllImport("ART2933.DLL")]
         public static extern int ART2933_ReleaseSystemEvent(System.IntPtr hEvent);
         [DllImport("ART2933.DLL")]
-        public static extern int ART2933_CreateVBThread(ref System.IntPtr hThread, int RoutineAddr);
+        public static extern int ART2933_CreateVBThread(ref System.IntPtr hThread, System.IntPtr RoutineAddr);
         [DllImport("ART2933.DLL")]
         public static extern int ART2933_TerminateVBThread(System.IntPtr hThread);
         [DllImport("ART2933.DLL")]

@@ -13,11 +13,11 @@ namespace Sys
         [DllImport("PCI2312.DLL")]
         public static extern nint PCI2312_CreateDevice(int DeviceID);
         [DllImport("PCI2312.DLL")]
-        public static extern nint PCI2312_CreateFileObject(nint hDevice, ref string szNewFileName, int Mode);
+        public static extern nint PCI2312_CreateFileObject(nint hDevice, string szNewFileName, int Mode);
         [DllImport("PCI2312.DLL")]
         public static extern nint PCI2312_CreateSystemEvent();
         [DllImport("PCI2312.DLL")]
-        public static extern bool PCI2312_CreateVBThread(ref nint hThread, int StartThread);
+        public static extern bool PCI2312_CreateVBThread(ref nint hThread, nint StartThread);
         [DllImport("PCI2312.DLL")]
         public static extern bool PCI2312_DelayTime(nint hDevice, int nTime);
         [DllImport("PCI2312.DLL")]
@@ -31,7 +31,7 @@ namespace Sys
         [DllImport("PCI2312.DLL")]
         public static extern int PCI2312_GetDeviceIntCount(nint hDevice);
         [DllImport("PCI2312.DLL")]
-        public static extern ulong PCI2312_GetDiskFreeBytes(ref string szDiskName);
+        public static extern ulong PCI2312_GetDiskFreeBytes(string szDiskName);
         [DllImport("PCI2312.DLL")]
         public static extern uint PCI2312_GetFileLength(nint hFileObject);
         [DllImport("PCI2312.DLL")]

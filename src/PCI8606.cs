@@ -282,7 +282,7 @@ namespace Sys
         /// <returns></returns>
         public static extern int PCI8606_InitDeviceDmaAD(IntPtr hDevice,
                                                IntPtr hDmaEvent,
-                                               Int16 ADBuffer,
+                                               ref Int16 ADBuffer,
                                                int nReadSizeWords,
                                               int nSegmentCount,
                                               int nSegmentSizeWords,
@@ -436,7 +436,7 @@ namespace Sys
         //                      strFileName --- 文件名字
         //                       Mode        --- 文件打开方式
         // Return :         --- 文件对象句柄
-        public static extern System.IntPtr PCI8606_CreateFileObject(IntPtr hDevice, ref string strFileName, int Mode);
+        public static extern System.IntPtr PCI8606_CreateFileObject(IntPtr hDevice, string strFileName, int Mode);
 
         [DllImport("PCI8606.DLL")]
         // Description:       将数据写入文件
@@ -470,7 +470,7 @@ namespace Sys
         [DllImport("PCI8606.DLL")]
         // Description:     取磁盘剩余空间
         // Parameters:         strDiskName ---  磁盘名
-        public static extern int PCI8606_GetDiskFreeBytes(ref string strDiskName);
+        public static extern int PCI8606_GetDiskFreeBytes(string strDiskName);
 
         // Description： 创建系统事件对象
         // Return: Event handle
@@ -482,27 +482,27 @@ namespace Sys
 
         // 保存与读取整型参数
         [DllImport("PCI8606.DLL")]
-        public static extern int PCI8606_SaveParaInt(IntPtr hDevice, ref string strParaName, int nValue);
+        public static extern int PCI8606_SaveParaInt(IntPtr hDevice, string strParaName, int nValue);
 
         [DllImport("PCI8606.DLL")]
-        public static extern uint PCI8606_LoadParaInt(IntPtr hDevice, ref string strParaName, int nDefaultVal);
+        public static extern uint PCI8606_LoadParaInt(IntPtr hDevice, string strParaName, int nDefaultVal);
 
         // 保存与读取字符串参数
         [DllImport("PCI8606.DLL")]
-        public static extern int PCI8606_SaveParaString(IntPtr hDevice, ref string strParaName, ref string strParaVal);
+        public static extern int PCI8606_SaveParaString(IntPtr hDevice, string strParaName, string strParaVal);
 
         [DllImport("PCI8606.DLL")]
-        public static extern int PCI8606_LoadParaString(IntPtr hDevice, ref string strParaName, ref string strParaVal, ref string strDefaultVal);
+        public static extern int PCI8606_LoadParaString(IntPtr hDevice, string strParaName, System.Text.StringBuilder strParaVal, string strDefaultVal);
 
         [DllImport("PCI8606.DLL")]
         // 最后操作失败的原因
         // Parameters:
         //  strFuncName -- 失败的功能函数名
         //  strErrorMsg -- 返回具体失败原因
-        public static extern uint PCI8606_GetLastErrorEx(ref string strFuncName, ref string strErrorMsg);
+        public static extern uint PCI8606_GetLastErrorEx(string strFuncName, System.Text.StringBuilder strErrorMsg);
 
         [DllImport("PCI8606.DLL")]
         // 移除最后的错误记录
-        public static extern int PCI8606_RemoveLastErrorEx(ref string strFuncName);
+        public static extern int PCI8606_RemoveLastErrorEx(string strFuncName);
     }
 }

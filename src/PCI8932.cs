@@ -117,7 +117,7 @@ namespace Sys
                 unsafe public static extern uint PCI8932_ReadPortULong(IntPtr hDevice, uint nPort);
 
             [DllImport("PCI8932.DLL")]
-                unsafe public static extern IntPtr PCI8932_CreateFileObject(IntPtr hDevice, ref string strFileName,int Mode);
+                unsafe public static extern IntPtr PCI8932_CreateFileObject(IntPtr hDevice, string strFileName,int Mode);
             [DllImport("PCI8932.DLL")]
                 unsafe public static extern int  PCI8932_WriteFile(IntPtr hFileObject,ref short pDataBuffer, int nWriteSizeBytes);
             [DllImport("PCI8932.DLL")]
@@ -147,10 +147,10 @@ namespace Sys
             [DllImport("PCI8932.DLL")]
                 unsafe public static extern int  PCI8932_SaveParaString(IntPtr hDevice,string strParaName,string strParaVal);
             [DllImport("PCI8932.DLL")]
-                unsafe public static extern int  PCI8932_LoadParaString(IntPtr hDevice,string strParaName,string strParaVal,string strDefaultVal);
+                unsafe public static extern int  PCI8932_LoadParaString(IntPtr hDevice,string strParaName,System.Text.StringBuilder strParaVal,string strDefaultVal);
 
             [DllImport("PCI8932.DLL")]
-                unsafe public static extern uint PCI8932_GetLastErrorEx(string strFuncName,string strErrorMsg);
+                unsafe public static extern uint PCI8932_GetLastErrorEx(string strFuncName,System.Text.StringBuilder strErrorMsg);
             [DllImport("PCI8932.DLL")]
                 unsafe public static extern int  PCI8932_RemoveLastErrorEx(string strFuncName);
     }

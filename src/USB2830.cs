@@ -168,7 +168,7 @@ namespace Sys
         public static extern int USB2830_ReleaseSystemEvent(System.IntPtr hEvent);
 
         [DllImport("USB2830.DLL")]
-        public static extern int USB2830_CreateVBThread(ref System.IntPtr hThread, UInt16 RoutineAddr);
+        public static extern int USB2830_CreateVBThread(ref System.IntPtr hThread, System.IntPtr RoutineAddr);
 
         [DllImport("USB2830.DLL")]
 		public static extern int USB2830_TerminateVBThread(System.IntPtr hThread);
@@ -192,10 +192,10 @@ namespace Sys
 		public static extern int USB2830_SaveParaString(System.IntPtr hDevice, string strParaName, string strParaVal);
 
         [DllImport("USB2830.DLL")]
-		public static extern int USB2830_LoadParaString(System.IntPtr hDevice, string strParaName, string strParaVal, string strDefaultVal);
+		public static extern int USB2830_LoadParaString(System.IntPtr hDevice, string strParaName, System.Text.StringBuilder strParaVal, string strDefaultVal);
 
         [DllImport("USB2830.DLL")]
-		public static extern UInt32 USB2830_GetLastErrorEx(string strFuncName, string strErrorMsg);
+		public static extern UInt32 USB2830_GetLastErrorEx(string strFuncName, System.Text.StringBuilder strErrorMsg);
 
 	} 
 

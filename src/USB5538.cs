@@ -79,7 +79,7 @@ namespace Sys
 		[DllImport("USB5538.DLL")]
 		public static extern int USB5538_TerminateVBThread(System.IntPtr hThread);
 		[DllImport("USB5538.DLL")]
-		public static extern int USB5538_GetAppPath(string strAppPath, int PathSizeBytes);
+		public static extern int USB5538_GetAppPath(System.Text.StringBuilder strAppPath, int PathSizeBytes);
 		[DllImport("USB5538.DLL")]
 		public static extern int USB5538_kbhit();
 		[DllImport("USB5538.DLL")]
@@ -91,12 +91,12 @@ namespace Sys
 		[DllImport("USB5538.DLL")]
 		public static extern int USB5538_SaveParaString(System.IntPtr hDevice, string strParaName, string strParaVal);
 		[DllImport("USB5538.DLL")]
-		public static extern int USB5538_LoadParaString(System.IntPtr hDevice, string strParaName, string strParaVal, string strDefaultVal);
+		public static extern int USB5538_LoadParaString(System.IntPtr hDevice, string strParaName, System.Text.StringBuilder strParaVal, string strDefaultVal);
 
 
 		//ERROR
 		[DllImport("USB5538.DLL")]
-		public static extern uint USB5538_GetLastErrorEx(string strFuncName, string strErrorMsg);
+		public static extern uint USB5538_GetLastErrorEx(string strFuncName, System.Text.StringBuilder strErrorMsg);
 
 	}
 }
