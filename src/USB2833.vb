@@ -138,10 +138,10 @@ Module USB2833
 
     Declare Function USB2833_GetDevVersion Lib "USB2833" (ByVal hDevice As Integer, _
                                                           ByRef pulFmwVersion As UInt32, _
-                                                          ByRef pulDriverVersion As UInt32)
+                                                          ByRef pulDriverVersion As UInt32) As Integer
     '文件I/O，用于存储一些仪器的量测数据或设置之用（诸如斜坡波数据或多步设置之值）
-    Declare Function USB2833_CreateFileObject Lib "USB2833" (ByVal hDevice As Int64, _
-                                                             <MarshalAs(UnmanagedType.AnsiBStr)> ByRef strFileName As String, _
+    Declare Function USB2833_CreateFileObject Lib "USB2833" (ByVal hDevice As Integer, _
+                                                             ByVal strFileName As String, _
                                                              ByVal Mode As Integer) As Int64
 
     '函数功能：将数据写入已撷取的档案中，并且移动档案指针到写入的档案资料的末端。
@@ -170,10 +170,10 @@ Module USB2833
 
     '函数功能：获取磁盘空间
     '函数参数：strDiskName
-    Declare Function USB2833_GetDiskFreeBytes Lib "USB2833" (<MarshalAs(UnmanagedType.AnsiBStr)> ByRef strDiskName As String) As Int64
+    Declare Function USB2833_GetDiskFreeBytes Lib "USB2833" (ByVal strDiskName As String) As Int64
 
     '多线程事件控制函数，用于创建显示一个非自动复位的事件。
-    Declare Function USB2833_CreateSystemEvent Lib "USB2833" (ByVal [void] As Object) As Int64
+    Declare Function USB2833_CreateSystemEvent Lib "USB2833" () As Int64
 
     '函数功能：释放事件内核对象。
     '函数参数：hEvent 事件句柄。
@@ -183,7 +183,7 @@ Module USB2833
     Declare Function USB2833_CreateVBThread Lib "USB2833" (ByRef hThread As Int64, ByVal RoutineAddr As Int64) As Boolean
 
     '终止VB线程
-    Declare Function USB2833_TerminateVBThread Lib "USB2833" (ByVal hThread As Int64)
+    Declare Function USB2833_TerminateVBThread Lib "USB2833" (ByVal hThread As Int64) As Boolean
 
     '放函数用来判断是否有输入
     Declare Function USB2833_kbhit Lib "USB2833" () As Boolean
@@ -192,19 +192,19 @@ Module USB2833
     Declare Function USB2833_getch Lib "USB2833" () As Integer
 
     '保存一个整型的参数值
-    Declare Function USB2833_SaveParaInt Lib "USB2833" (ByVal hDevice As Int64, <MarshalAs(UnmanagedType.AnsiBStr)> ByRef strParaName As String, ByVal nValue As Integer) As Boolean
+    Declare Function USB2833_SaveParaInt Lib "USB2833" (ByVal hDevice As Integer, ByVal strParaName As String, ByVal nValue As Integer) As Boolean
 
     '读取一个整型的参数值  
-    Declare Function USB2833_LoadParaInt Lib "USB2833" (ByVal hDevice As Int64, <MarshalAs(UnmanagedType.AnsiBStr)> ByRef strParaName As String, ByVal nDefaultVal As Integer) As Integer
+    Declare Function USB2833_LoadParaInt Lib "USB2833" (ByVal hDevice As Integer, ByVal strParaName As String, ByVal nDefaultVal As Integer) As Integer
 
     '保存一个字符串型的参数值 
-    Declare Function USB2833_SaveParaString Lib "USB2833" (ByVal hDevice As Int64, <MarshalAs(UnmanagedType.AnsiBStr)> ByRef strParaName As String, <MarshalAs(UnmanagedType.AnsiBStr)> ByRef strParaVal As String) As Boolean
+    Declare Function USB2833_SaveParaString Lib "USB2833" (ByVal hDevice As Integer, ByVal strParaName As String, ByVal strParaVal As String) As Boolean
 
     '读取一个字符串型的参数值
-    Declare Function USB2833_LoadParaString Lib "USB2833" (ByVal hDevice As Int64, <MarshalAs(UnmanagedType.AnsiBStr)> ByRef strParaName As String, <MarshalAs(UnmanagedType.AnsiBStr)> ByRef strParaVal As String, <MarshalAs(UnmanagedType.AnsiBStr)> ByRef strDefaultVal As String) As Boolean
+    Declare Function USB2833_LoadParaString Lib "USB2833" (ByVal hDevice As Integer, ByVal strParaName As String, ByVal strParaVal As String, ByVal strDefaultVal As String) As Boolean
 
     '获取错误代码及信息
-    Declare Function USB2833_GetLastErrorEx Lib "USB2833" (<MarshalAs(UnmanagedType.AnsiBStr)> ByRef strFuncName As String, <MarshalAs(UnmanagedType.AnsiBStr)> ByRef strErrorMsg As String) As Integer
+    Declare Function USB2833_GetLastErrorEx Lib "USB2833" (ByVal strFuncName As String, ByVal strErrorMsg As String) As Integer
 
 End Module
 End Namespace
