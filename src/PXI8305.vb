@@ -110,7 +110,7 @@ Module PXI8305
 	
 	' **********function definitions *************
 
-    Public Declare Function PXI8305_CreateDevice Lib "PXI8305" (ByVal DeviceLgcID As Integer) As Integer
+    Public Declare Function PXI8305_CreateDevice Lib "PXI8305" (ByVal DeviceLgcID As Integer) As IntPtr
 
     Public Declare Function PXI8305_GetDeviceCount Lib "PXI8305" (ByVal hDevice As IntPtr) As Integer
 
@@ -125,11 +125,11 @@ Module PXI8305
 
     Public Declare Function PXI8305_StartDeviceProAD Lib "PXI8305" (ByVal hDevice As IntPtr) As Integer
 
-    Public Declare Function PXI8305_ReadDeviceProAD_Npt Lib "PXI8305" (ByVal hDevice As IntPtr, ByVal ADBuffer As System.UInt16, ByVal Int32nReadSizeWords As Integer, ByRef nRetSizeWords As Integer) As Integer
+    Public Declare Function PXI8305_ReadDeviceProAD_Npt Lib "PXI8305" (ByVal hDevice As IntPtr, ByRef ADBuffer As System.UInt16, ByVal Int32nReadSizeWords As Integer, ByRef nRetSizeWords As Integer) As Integer
 
     Public Declare Function PXI8305_GetDevStatusProAD Lib "PXI8305" (ByVal hDevice As IntPtr, ByRef pADStatus As PXI8305_STATUS_AD) As Integer
 
-    Public Declare Function PXI8305_ReadDeviceProAD_Half Lib "PXI8305" (ByVal hDevice As IntPtr, ByVal ADBuffer As System.UInt16, ByVal Int32nReadSizeWords As Integer, ByRef nRetSizeWords As Integer) As Integer
+    Public Declare Function PXI8305_ReadDeviceProAD_Half Lib "PXI8305" (ByVal hDevice As IntPtr, ByRef ADBuffer As System.UInt16, ByVal Int32nReadSizeWords As Integer, ByRef nRetSizeWords As Integer) As Integer
 
     Public Declare Function PXI8305_StopDeviceProAD Lib "PXI8305" (ByVal hDevice As IntPtr) As Integer
 
@@ -226,7 +226,7 @@ Module PXI8305
 
     Public Declare Function PXI8305_CreateSystemEvent Lib "PXI8305" () As IntPtr
 
-    Public Declare Function PXI8305_ReleaseSystemEvent Lib "PXI8305" (ByVal hEvent As Integer) As Integer
+    Public Declare Function PXI8305_ReleaseSystemEvent Lib "PXI8305" (ByVal hEvent As IntPtr) As Integer
 
     ''' <summary>
     ''' A Declare with no Ansi, Unicode or Auto modifier marshals its String arguments as ANSI.
@@ -248,22 +248,22 @@ Module PXI8305
     ''' Reordering or inserting fields shifts every field after the change.
     ''' </summary>
     Public Structure PXI8305_PARA_AD
-        Dim ADMode As Long
-        Dim FirstChannel As Long
-        Dim LastChannel As Long
-        Dim Frequency As Long
-        Dim GroupInterval As Long
-        Dim LoopsOfGroup As Long
-        Dim Gains As Long
-        Dim InputRange As Long
-        Dim TriggerMode As Long
-        Dim TriggerType As Long
-        Dim TriggerDir As Long
-        Dim ClockSource As Long
-        Dim bClockOutput As Long
-        Dim bPXIClockSourceDir As Long
-        Dim PXIClockSource As Long
-        Dim GroundingMode As Long
+        Dim ADMode As Integer
+        Dim FirstChannel As Integer
+        Dim LastChannel As Integer
+        Dim Frequency As Integer
+        Dim GroupInterval As Integer
+        Dim LoopsOfGroup As Integer
+        Dim Gains As Integer
+        Dim InputRange As Integer
+        Dim TriggerMode As Integer
+        Dim TriggerType As Integer
+        Dim TriggerDir As Integer
+        Dim ClockSource As Integer
+        Dim bClockOutput As Integer
+        Dim bPXIClockSourceDir As Integer
+        Dim PXIClockSource As Integer
+        Dim GroundingMode As Integer
     End Structure
 	
 	''' <summary>
@@ -271,9 +271,9 @@ Module PXI8305
 	''' applies as for PXI8305_PARA_AD.
 	''' </summary>
 	Public Structure PXI8305_STATUS_AD
-		Dim bNotEmpty As Long
-		Dim bHalf As Long
-		Dim bOverflow As Long
+		Dim bNotEmpty As Integer
+		Dim bHalf As Integer
+		Dim bOverflow As Integer
 	End Structure
 	
 End Module
