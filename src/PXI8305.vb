@@ -125,11 +125,11 @@ Module PXI8305
 
     Public Declare Function PXI8305_StartDeviceProAD Lib "PXI8305" (ByVal hDevice As IntPtr) As Integer
 
-    Public Declare Function PXI8305_ReadDeviceProAD_Npt Lib "PXI8305" (ByVal hDevice As IntPtr, ByRef ADBuffer As System.UInt16, ByVal Int32nReadSizeWords As Integer, ByRef nRetSizeWords As Integer) As Integer
+    Public Declare Function PXI8305_ReadDeviceProAD_Npt Lib "PXI8305" (ByVal hDevice As IntPtr, ByRef ADBuffer As System.UInt16, ByVal nReadSizeWords As Integer, ByRef nRetSizeWords As Integer) As Integer
 
     Public Declare Function PXI8305_GetDevStatusProAD Lib "PXI8305" (ByVal hDevice As IntPtr, ByRef pADStatus As PXI8305_STATUS_AD) As Integer
 
-    Public Declare Function PXI8305_ReadDeviceProAD_Half Lib "PXI8305" (ByVal hDevice As IntPtr, ByRef ADBuffer As System.UInt16, ByVal Int32nReadSizeWords As Integer, ByRef nRetSizeWords As Integer) As Integer
+    Public Declare Function PXI8305_ReadDeviceProAD_Half Lib "PXI8305" (ByVal hDevice As IntPtr, ByRef ADBuffer As System.UInt16, ByVal nReadSizeWords As Integer, ByRef nRetSizeWords As Integer) As Integer
 
     Public Declare Function PXI8305_StopDeviceProAD Lib "PXI8305" (ByVal hDevice As IntPtr) As Integer
 
