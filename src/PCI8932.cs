@@ -39,8 +39,8 @@ namespace Sys
         public const int PCI8932_modeRead		    = 0x0000;
         public const int PCI8932_modeWrite		    = 0x0001;
         public const int PCI8932_modeReadWrite	    = 0x0002;
-        public const int PCI8932_modeCreate		    = unchecked((int)0x00001000);
-        public const int PCI8932_typeText		    = unchecked((int)0x00004000);
+        public const int PCI8932_modeCreate		    = 0x00001000;
+        public const int PCI8932_typeText		    = 0x00004000;
 
         public const int PCI8932_REG_MEM_PLXCHIP	= 0x0000;
         public const int PCI8932_REG_IO_CPLD		= 0x0001;
