@@ -75,10 +75,10 @@ namespace Sys
 		public static extern int PCH2531_WritePortByte(IntPtr hDevice, uint nPort, byte Value);
 
 		[DllImport("PCH2531.DLL", EntryPoint = "PCH2531_WritePortWord")]
-		public static extern int PCH2531_WritePortByte(IntPtr hDevice, uint nPort, short Value);
+		public static extern int PCH2531_WritePortWord(IntPtr hDevice, uint nPort, short Value);
 
 		[DllImport("PCH2531.DLL", EntryPoint = "PCH2531_WritePortUInt32Ex")]
-		public static extern int PCH2531_WritePortByte(IntPtr hDevice, uint nPort, uint Value);
+		public static extern int PCH2531_WritePortUInt32Ex(IntPtr hDevice, uint nPort, uint Value);
 
 		[DllImport("PCH2531.DLL", EntryPoint = "PCH2531_ReadPortByte")]
 		public static extern byte PCH2531_ReadPortByte(IntPtr hDevice, uint nPort);
