@@ -1,4 +1,3 @@
-Imports System.Runtime.InteropServices
 Imports System.Math
 
 Namespace Sys
